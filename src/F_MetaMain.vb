@@ -338,6 +338,7 @@ Public Class F_MetaMain
                     ' Example: with 25 rows the range is 0 to 24, matching the zero-based Rows
                     ' index.
                     HS_TestClass_RecNr.Maximum = pTestDS.Tables(0).Rows.Count - 1
+                    HS_TestClass_RecNr.LargeChange = 1
                 End If
             End If
 
@@ -403,7 +404,7 @@ Public Class F_MetaMain
                                            Type.GetType(MetaCol.PropType), _
                                            MetaCol.PropDescription, Value, _
                                            MetaCol.PropCategory, _
-                                           MetaCol(pTestDBConn), _
+                                           MetaCol.PropValueListArr(pTestDBConn), _
                                            MetaCol.PropValueIDArr(pTestDBConn), _
                                            False _
                                            )
