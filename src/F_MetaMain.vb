@@ -420,8 +420,9 @@ Public Class F_MetaMain
 
                 TestClass(MetaCol.PropName) = Value
             Next
-            ' Assigning SelectedObject again makes the grid re-read the changed values.
+            ' Refresh makes the grid re-read the changed values; Mono ignores the same object assigned again.
             PG_TestClass.SelectedObject = TestClass
+            PG_TestClass.Refresh()
         End If
     End Sub
 

@@ -160,8 +160,10 @@ Public Class MainFormTests
       Dim Bar As HScrollBar = F.HS_TestClass_RecNr
       Dim RightArrow As New MouseEventArgs(MouseButtons.Left, 1, Bar.Width - 3, Bar.Height \ 2, 0)
       For Each Expected As Integer In {1002, 1003, 1003}
+        Dim Shown As GridItem = F.PG_TestClass.SelectedGridItem
         Raise(Bar, "OnMouseDown", RightArrow)
         Raise(Bar, "OnMouseUp", RightArrow)
+        Assert.NotSame(Shown, F.PG_TestClass.SelectedGridItem)
         Assert.Equal(Expected, CInt(TD("ArticleID")))
       Next
       Assert.Equal("Lamp", CStr(TD("ArticleName")))
