@@ -128,8 +128,7 @@ Public Class MainFormTests
 
   <Fact()> Public Sub TestClass_ShowsTableAsClassWithRow0AndValueLists()
     Using F As F_MetaMain = OpenMain()
-      LoadConfig(F, Sample("Config.mdb"))
-      LoadTestDB(F, Sample("TestData.mdb"))
+      LoadBoth(F)
       Dim TD As TORTERIOTypeDesc = ShowTestClass(F, Node(F, 0, 0))
       Assert.Equal("ArticleID=1001 [Article No./Keys/Int32]; ArticleName=Chair [Name/General/String]; " & _
                    "Price=49.5 [Price/General/Double]; Color=Green [Colour/Look/Int32]; Size=M [Size/Look/String]", Shown(TD))
@@ -154,16 +153,15 @@ Public Class MainFormTests
 
   <Fact()> Public Sub ScrollBar_ShowsValuesOfRowN()
     Using F As F_MetaMain = OpenMain()
-      LoadConfig(F, Sample("Config.mdb"))
-      LoadTestDB(F, Sample("TestData.mdb"))
+      LoadBoth(F)
       Dim TD As TORTERIOTypeDesc = ShowTestClass(F, Node(F, 0, 0))
       Dim Bar As HScrollBar = F.HS_TestClass_RecNr
       Dim RightArrow As New MouseEventArgs(MouseButtons.Left, 1, Bar.Width - 3, Bar.Height \ 2, 0)
       For Each Expected As Integer In {1002, 1003, 1003}
-        Dim Shown As GridItem = F.PG_TestClass.SelectedGridItem
+        Dim Item As GridItem = F.PG_TestClass.SelectedGridItem
         Raise(Bar, "OnMouseDown", RightArrow)
         Raise(Bar, "OnMouseUp", RightArrow)
-        Assert.NotSame(Shown, F.PG_TestClass.SelectedGridItem)
+        Assert.NotSame(Item, F.PG_TestClass.SelectedGridItem)
         Assert.Equal(Expected, CInt(TD("ArticleID")))
       Next
       Assert.Equal("Lamp", CStr(TD("ArticleName")))
@@ -172,8 +170,7 @@ Public Class MainFormTests
 
   <Fact()> Public Sub Closing_ReleasesBothDatabases()
     Dim F As F_MetaMain = OpenMain()
-    LoadConfig(F, Sample("Config.mdb"))
-    LoadTestDB(F, Sample("TestData.mdb"))
+    LoadBoth(F)
     Dim ConfigConn As ISHDBObject = DirectCast(Field(Field(F, "pConfigDB"), "pDBConn"), ISHDBObject)
     Dim TestConn As ISHDBObject = DirectCast(Field(F, "pTestDBConn"), ISHDBObject)
     F.Close()

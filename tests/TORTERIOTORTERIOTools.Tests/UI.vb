@@ -42,6 +42,11 @@ Friend Module UI
     F.CMD_TestClass_DBLoad.PerformClick()
   End Sub
 
+  Friend Sub LoadBoth(ByVal F As F_MetaMain)
+    LoadConfig(F, Sample("Config.mdb"))
+    LoadTestDB(F, Sample("TestData.mdb"))
+  End Sub
+
   Friend Function Node(ByVal F As F_MetaMain, ByVal ParamArray Path() As Integer) As TreeNode
     Dim Nodes As TreeNodeCollection = F.TREE_Full.Nodes
     Dim Found As TreeNode = Nothing
