@@ -31,6 +31,7 @@ Public Class TORTERIOMeta
         TORTERIOMessaging.MessageAdd("Missing DBConn-Object", "TORTERIO.TORTERIOTools.TORTERIOMeta.ConfigDB.New", Nothing, MsgTypes.ERR, False, Nothing)
       Else
         Call myNew(DBConn, Nodes)
+        If Err.Number <> 0 Then TORTERIOMessaging.MessageAdd("Error reading Metadata", "TORTERIO.TORTERIOTools.TORTERIOMeta.ConfigDB.New", Err, MsgTypes.ERR, False, Nothing)
       End If
       On Error GoTo 0
     End Sub
@@ -56,6 +57,7 @@ Public Class TORTERIOMeta
 
       If Not TORTERIOMessaging.MessagesErrOccured(LastErrID) Then
         Call myNew(DBConn, Nodes)
+        If Err.Number <> 0 Then TORTERIOMessaging.MessageAdd("Error reading Metadata", "TORTERIO.TORTERIOTools.TORTERIOMeta.ConfigDB.New", Err, MsgTypes.ERR, False, Nothing)
       End If
       On Error Resume Next
     End Sub
@@ -135,6 +137,7 @@ Public Class TORTERIOMeta
         While EnumDBs.MoveNext = True
           descriptorRow = DirectCast(EnumDBs.Current, DataRow)
           Err.Clear()
+          LastErrID = TORTERIOMessaging.MessagesLastID(MsgTypes.ERR)
           oMetaDB = New TORTERIOMetaDB(descriptorRow)
           If oMetaDB Is Nothing OrElse Err.Number <> 0 OrElse TORTERIOMessaging.MessagesErrOccured(LastErrID) Then
             TORTERIOMessaging.MessageAdd("Error reading table 'T_MetaDB'", "TORTERIO.TORTERIOTools.TORTERIOMeta.ConfigDB.myNew", Err, MsgTypes.ERR, False, Nothing)
@@ -209,10 +212,11 @@ Public Class TORTERIOMeta
       Dim oMetaDB As TORTERIOMetaDB = DirectCast(pMetaDBColl.Item(DBName.Trim.ToUpper), TORTERIOMetaDB)
       If Not oMetaDB Is Nothing Then
         ' MetaTableColl is Nothing for a database with no table rows, and an unknown ClassName
-        ' raises. In both cases oMetaTable stays Nothing and nothing is added.
+        ' raises. In both cases oMetaTable stays Nothing and nothing is added, as for a table
+        ' with no column rows.
         Dim oMetaTable As TORTERIOMetaTable = DirectCast(oMetaDB.MetaTableColl.Item(ClassName.Trim.ToUpper), TORTERIOMetaTable)
         'Get all columns and populate with properties
-        If Not oMetaTable Is Nothing Then
+        If Not oMetaTable Is Nothing AndAlso Not oMetaTable.MetaColColl Is Nothing Then
           Dim oMetaCol As TORTERIOMetaCol
           Dim v As Object = Nothing
           Dim EnumCols As IEnumerator = oMetaTable.MetaColColl.GetEnumerator()
@@ -224,23 +228,24 @@ Public Class TORTERIOMeta
             If Not Row Is Nothing Then
               v = Row.Item(oMetaCol.ColName)
               If Err.Number <> 0 Then
-                Err.Clear()
                 TORTERIOMessaging.MessageAdd("CreateProperty failed ('" & oMetaCol.ColName & "')", "TORTERIO.TORTERIOTools.TORTERIOMeta.ConfigDB.CreateProperties", Err, MsgTypes.ERR, False, Nothing)
+                Err.Clear()
               End If
             End If
 
             'Fill Valuelist with lookup-information (cached)
-            If oMetaCol.PropValueListSql.Length > 0 AndAlso Not DBConnValueList Is Nothing Then
+            If oMetaCol.PropValueListStr.Length > 0 OrElse (oMetaCol.PropValueListSql.Length > 0 AndAlso Not DBConnValueList Is Nothing) Then
               ' System.Type.GetType resolves only assembly-qualified names, or types in mscorlib
-              ' or the calling assembly. Otherwise it returns Nothing. PropValueListArr and
-              ' PropValueIDArr run the same SQL, so texts and IDs line up by index.
+              ' or the calling assembly, so a stored PropTypeAssembly is appended. A fixed list
+              ' string has texts only; otherwise PropValueListArr and PropValueIDArr run the same
+              ' SQL, so texts and IDs line up by index.
               DestClass.AddProperty(oMetaCol.PropName, oMetaCol.PropDisplayName, _
-                System.Type.GetType(oMetaCol.PropType), oMetaCol.PropDescription, _
+                System.Type.GetType(oMetaCol.PropType & If(oMetaCol.PropTypeAssembly.Length > 0, ", " & oMetaCol.PropTypeAssembly, "")), oMetaCol.PropDescription, _
                 v, oMetaCol.PropCategory, _
                 oMetaCol.PropValueListArr(DBConnValueList), oMetaCol.PropValueIDArr(DBConnValueList), False)
             Else
               DestClass.AddProperty(oMetaCol.PropName, oMetaCol.PropDisplayName, _
-                System.Type.GetType(oMetaCol.PropType), oMetaCol.PropDescription, _
+                System.Type.GetType(oMetaCol.PropType & If(oMetaCol.PropTypeAssembly.Length > 0, ", " & oMetaCol.PropTypeAssembly, "")), oMetaCol.PropDescription, _
                 v, oMetaCol.PropCategory, Nothing, Nothing, False)
             End If
           End While
@@ -414,7 +419,7 @@ Public Class TORTERIOMeta
       LastErrID = TORTERIOMessaging.MessagesLastID(MsgTypes.ERR)
 
       If pID > 0 Then
-        pDBConnColl.Remove(Me.ID)
+        If pDBConnColl.Contains(Key) AndAlso pDBConnColl(Key) Is Me Then pDBConnColl.Remove(Key)
 
         Call DBConnClose()
         pID = -1
@@ -989,14 +994,14 @@ Public Class TORTERIOMeta
 
     ''' <summary>
     ''' This keeps its own cache, separate from the text list, so the lookup SQL runs once for IDs
-    ''' and once for texts.
+    ''' and once for texts. A fixed list string has no IDs, as PropValueListArr then ignores the SQL.
     ''' </summary>
     Public ReadOnly Property PropValueIDArr(Optional ByVal DBConn As ISHDBObject = Nothing) As Integer()
       Get
         On Error Resume Next
         Dim Retval() As Integer = Nothing
 
-        If PropValueListSql.Trim.Length > 0 AndAlso Not DBConn Is Nothing Then
+        If PropValueListStr.Trim.Length = 0 AndAlso PropValueListSql.Trim.Length > 0 AndAlso Not DBConn Is Nothing Then
           Dim FromCache As Boolean = False
           If pCachedPropValIDsColl Is Nothing Then
             FromCache = False

@@ -34,6 +34,7 @@ Public Class ConfigDBTests
     Assert.Equal(1002, CInt(TD("ArticleID")))
     Assert.Equal("XL", CStr(TD("Size")))
     Assert.Equal("Blue", TD.GetProperties()("Color").Converter.ConvertToString(TD("Color")))
+    Assert.Equal("S,M,L,XL", String.Join(",", TD.GetProperties()("Size").Converter.GetStandardValues().Cast(Of String)()))
   End Sub
 
   <Fact()> Public Sub PropertiesFillValues_SetsSameNamedProperties()
@@ -82,6 +83,12 @@ Public Class ConfigDBTests
     Assert.Same(Article, DirectCast(Article.MetaColColl(1), TORTERIOMetaCol).MetaTable)
     Dim Archive As TORTERIOMetaDB = DirectCast(Config.MetaDBColl("ARCHIVE"), TORTERIOMetaDB)
     Assert.Equal(1, Archive.MetaTableColl.Count)
+    Dim Conn As New ISHDBObject(MDBFileToOLEConnectionString(Sample("Config.mdb")))
+    Dim First As New ConfigDB(Conn)
+    First.myFinalize()
+    Dim MsgID As Long = MessagesLastID(MsgTypes.ERR)
+    Assert.Null(New ConfigDB(Conn).MetaDBColl)
+    Assert.True(MessagesErrOccured(MsgID))
   End Sub
 
   <Fact()> Public Sub ValueLists_FixedOrFromSql_IDsLineUp_SqlListIsCached()
