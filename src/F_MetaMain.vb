@@ -13,6 +13,7 @@ Public Class F_MetaMain
     'TestEnvironment
     Private pTestDBConn As ISHDBObject
     Private pTestDS As DataSet
+    Private pTestTable As TORTERIOMetaTable
 
 #Region "F_Main"
 
@@ -290,11 +291,17 @@ Public Class F_MetaMain
                 Call FinalizeTestDB()
             End If
         Else
+            Call MessageAdd("No FileName defined to open", _
+                            "TORTERIO.TORTERIOTools.TORTERIOMeta.F_Main.CMD_TestClass_DBLoad.Click", _
+                            Err, MsgTypes.All, True, Nothing)
         End If
 
         Me.ResumeLayout()
         Me.Cursor = Cursors.Default
 
+        If MessagesErrOccured(MsgID) Then
+            Call MessagesShow(MsgID, MsgTypes.All, Nothing, False, False, False)
+        End If
         On Error GoTo 0
     End Sub
 
@@ -355,6 +362,7 @@ Public Class F_MetaMain
         Else
             'Connect Propertygrid to created Typedescriptor
             PG_TestClass.SelectedObject = TD
+            pTestTable = TableHolder
         End If
     End Sub
 
@@ -366,12 +374,12 @@ Public Class F_MetaMain
         '* Setting TestClassValues will automatically cause propertyrefreshing in PG 
         '*******************************************************************************
         Dim TestClass As TORTERIOTypeDesc
-        ' The scroll handler takes the test class back from the grid instead of holding its own
-        ' reference.
+        ' The scroll handler takes the test class back from the grid, and the table it was built
+        ' from, whatever tree node is selected now.
         TestClass = CType(PG_TestClass.SelectedObject, TORTERIOTypeDesc)
 
         Call PGTestClass_UpdateValues(TestClass, _
-                                      CType(TREE_Full.SelectedNode.Tag, TORTERIOMetaTable) _
+                                      pTestTable _
                                      )
     End Sub
 
@@ -390,9 +398,9 @@ Public Class F_MetaMain
             For Each MetaCol In Table.MetaColColl
                 'Get Value of DB-Row selected in HScrollbar
                 Value = Nothing
-                ' Without a test dataset holding this table, properties are still created, but
-                ' with Nothing as value.
-                If pTestDS IsNot Nothing AndAlso pTestDS.Tables.Contains(Table.TableName) Then
+                ' Without a test dataset holding rows of this table, properties are still created,
+                ' but with Nothing as value.
+                If pTestDS IsNot Nothing AndAlso pTestDS.Tables.Contains(Table.TableName) AndAlso pTestDS.Tables(Table.TableName).Rows.Count > 0 Then
                     ' The scrollbar value is used directly as the row index. This relies on
                     ' Minimum 0 and Maximum Rows.Count - 1 set when the dataset was loaded.
                     Value = pTestDS.Tables(Table.TableName).Rows(HS_TestClass_RecNr.Value)(MetaCol.ColName)
@@ -401,7 +409,7 @@ Public Class F_MetaMain
                 'Add Property
                 Call TestClass.AddProperty(MetaCol.PropName, _
                                            MetaCol.PropDisplayName, _
-                                           Type.GetType(MetaCol.PropType), _
+                                           Type.GetType(MetaCol.PropType & If(MetaCol.PropTypeAssembly.Length > 0, ", " & MetaCol.PropTypeAssembly, "")), _
                                            MetaCol.PropDescription, Value, _
                                            MetaCol.PropCategory, _
                                            MetaCol.PropValueListArr(pTestDBConn), _
@@ -414,7 +422,7 @@ Public Class F_MetaMain
             For Each MetaCol In Table.MetaColColl
                 'Get Value of DB-Row selected in HScrollbar
                 Value = Nothing
-                If pTestDS IsNot Nothing AndAlso pTestDS.Tables.Contains(Table.TableName) Then
+                If pTestDS IsNot Nothing AndAlso pTestDS.Tables.Contains(Table.TableName) AndAlso pTestDS.Tables(Table.TableName).Rows.Count > 0 Then
                     Value = pTestDS.Tables(Table.TableName).Rows(HS_TestClass_RecNr.Value)(MetaCol.ColName)
                 End If
 

@@ -155,6 +155,7 @@ Public Class MainFormTests
     Using F As F_MetaMain = OpenMain()
       LoadBoth(F)
       Dim TD As TORTERIOTypeDesc = ShowTestClass(F, Node(F, 0, 0))
+      F.TREE_Full.SelectedNode = Node(F, 0, 0, 0)
       Dim Bar As HScrollBar = F.HS_TestClass_RecNr
       Dim RightArrow As New MouseEventArgs(MouseButtons.Left, 1, Bar.Width - 3, Bar.Height \ 2, 0)
       For Each Expected As Integer In {1002, 1003, 1003}
