@@ -409,7 +409,7 @@ Public Class F_MetaMain
                 'Add Property
                 Call TestClass.AddProperty(MetaCol.PropName, _
                                            MetaCol.PropDisplayName, _
-                                           Type.GetType(MetaCol.PropType & If(MetaCol.PropTypeAssembly.Length > 0, ", " & MetaCol.PropTypeAssembly, "")), _
+                                           MetaCol.PropSystemType, _
                                            MetaCol.PropDescription, Value, _
                                            MetaCol.PropCategory, _
                                            MetaCol.PropValueListArr(pTestDBConn), _

@@ -235,17 +235,15 @@ Public Class TORTERIOMeta
 
             'Fill Valuelist with lookup-information (cached)
             If oMetaCol.PropValueListStr.Length > 0 OrElse (oMetaCol.PropValueListSql.Length > 0 AndAlso Not DBConnValueList Is Nothing) Then
-              ' System.Type.GetType resolves only assembly-qualified names, or types in mscorlib
-              ' or the calling assembly, so a stored PropTypeAssembly is appended. A fixed list
-              ' string has texts only; otherwise PropValueListArr and PropValueIDArr run the same
-              ' SQL, so texts and IDs line up by index.
+              ' A fixed list string has texts only; otherwise PropValueListArr and PropValueIDArr
+              ' run the same SQL, so texts and IDs line up by index.
               DestClass.AddProperty(oMetaCol.PropName, oMetaCol.PropDisplayName, _
-                System.Type.GetType(oMetaCol.PropType & If(oMetaCol.PropTypeAssembly.Length > 0, ", " & oMetaCol.PropTypeAssembly, "")), oMetaCol.PropDescription, _
+                oMetaCol.PropSystemType, oMetaCol.PropDescription, _
                 v, oMetaCol.PropCategory, _
                 oMetaCol.PropValueListArr(DBConnValueList), oMetaCol.PropValueIDArr(DBConnValueList), False)
             Else
               DestClass.AddProperty(oMetaCol.PropName, oMetaCol.PropDisplayName, _
-                System.Type.GetType(oMetaCol.PropType & If(oMetaCol.PropTypeAssembly.Length > 0, ", " & oMetaCol.PropTypeAssembly, "")), oMetaCol.PropDescription, _
+                oMetaCol.PropSystemType, oMetaCol.PropDescription, _
                 v, oMetaCol.PropCategory, Nothing, Nothing, False)
             End If
           End While
@@ -911,6 +909,16 @@ Public Class TORTERIOMeta
     Public ReadOnly Property PropType() As String
       Get
         Return pPropType
+      End Get
+    End Property
+
+    ''' <summary>
+    ''' The type named by PropType, or Nothing. System.Type.GetType resolves only assembly-qualified
+    ''' names, or types in mscorlib or this assembly, so a stored PropTypeAssembly is appended.
+    ''' </summary>
+    Friend ReadOnly Property PropSystemType() As System.Type
+      Get
+        Return System.Type.GetType(PropType & If(PropTypeAssembly.Length > 0, ", " & PropTypeAssembly, ""))
       End Get
     End Property
 
