@@ -274,8 +274,6 @@ Public Class TORTERIOMeta
     )
       Try
         If Not Row Is Nothing Then
-          Dim LastErrID As Long = TORTERIOMessaging.MessagesLastID(MsgTypes.ERR)
-
           Dim oMetaDB As TORTERIOMetaDB = DirectCast(pMetaDBColl.Item(DBName.Trim.ToUpper), TORTERIOMetaDB)
           Dim oMetaTable As TORTERIOMetaTable = DirectCast(oMetaDB.MetaTableColl.Item(ClassName.Trim.ToUpper), TORTERIOMetaTable)
 
@@ -349,19 +347,19 @@ Public Class TORTERIOMeta
 
 
         If Not TORTERIOMessaging.MessagesErrOccured(LastErrID) Then
-          Dim EnumDBs As DataRow() = Row.GetChildRows("DBtoTABLE")
-          If Not EnumDBs Is Nothing AndAlso EnumDBs.GetLength(0) > 0 Then
+          Dim EnumTables As DataRow() = Row.GetChildRows("DBtoTABLE")
+          If Not EnumTables Is Nothing AndAlso EnumTables.GetLength(0) > 0 Then
             If pMetaTableColl Is Nothing Then pMetaTableColl = New Collection
 
             Dim descriptorRowTable As DataRow
-            Dim newMetaDBView As TORTERIOMetaTable
-            For Each descriptorRowTable In EnumDBs
-              newMetaDBView = New TORTERIOMetaTable(Me, descriptorRowTable)
+            Dim newMetaTable As TORTERIOMetaTable
+            For Each descriptorRowTable In EnumTables
+              newMetaTable = New TORTERIOMetaTable(Me, descriptorRowTable)
               If Not TORTERIOMessaging.MessagesErrOccured(LastErrID) Then
                 ' Table keys are class names, trimmed and upper-cased. A duplicate within one
                 ' database is rejected by Collection.Add.
-                pMetaTableColl.Add(newMetaDBView, newMetaDBView.Key)
-                Node.Nodes.Add(newMetaDBView.Node)
+                pMetaTableColl.Add(newMetaTable, newMetaTable.Key)
+                Node.Nodes.Add(newMetaTable.Node)
               End If
             Next
           End If
@@ -623,15 +621,15 @@ Public Class TORTERIOMeta
           If Not EnumCols Is Nothing AndAlso EnumCols.GetLength(0) > 0 Then
             If pMetaColColl Is Nothing Then pMetaColColl = New Collection
 
-            Dim descriptorRowTable As DataRow
-            Dim newMetaTableView As TORTERIOMetaCol
-            For Each descriptorRowTable In EnumCols
-              newMetaTableView = New TORTERIOMetaCol(Me, descriptorRowTable)
+            Dim descriptorRowCol As DataRow
+            Dim newMetaCol As TORTERIOMetaCol
+            For Each descriptorRowCol In EnumCols
+              newMetaCol = New TORTERIOMetaCol(Me, descriptorRowCol)
               If Not TORTERIOMessaging.MessagesErrOccured(LastErrID) Then
                 ' Columns are added without a key, so duplicates are kept and the order follows
                 ' the child rows.
-                pMetaColColl.Add(newMetaTableView)
-                Node.Nodes.Add(newMetaTableView.Node)
+                pMetaColColl.Add(newMetaCol)
+                Node.Nodes.Add(newMetaCol.Node)
               End If
             Next
           End If
@@ -964,9 +962,9 @@ Public Class TORTERIOMeta
           Else
             ' The cache is per column object and keyed by the trimmed SQL text. Entries are never
             ' refreshed, so later changes to the lookup table are not seen.
-            Dim CachedObjDic As CachedPropValList = DirectCast(pCachedPropValListColl.Item(PropValueListSql.Trim), CachedPropValList)
-            If Not CachedObjDic Is Nothing Then
-              Retval = CachedObjDic.pValList
+            Dim CachedValList As CachedPropValList = DirectCast(pCachedPropValListColl.Item(PropValueListSql.Trim), CachedPropValList)
+            If Not CachedValList Is Nothing Then
+              Retval = CachedValList.pValList
               FromCache = True
             Else
               FromCache = False
@@ -979,21 +977,20 @@ Public Class TORTERIOMeta
             ' is logged, Nothing is returned, and the query runs again on the next call.
             If DSFillFromSqlStr(DBConn, DS, PropValueListSql, "TEMP", True) > 0 Then
               ReDim Retval(DS.Tables("TEMP").Rows.Count - 1)
-              Dim CachedObjDic As CachedPropValList
+              Dim CachedValList As CachedPropValList
               Dim i As Integer
               For i = 0 To DS.Tables("TEMP").Rows.Count - 1
                 ' The display text comes from the second column (index 1). The lookup SQL must
                 ' return ID first and text second, as PropValueIDArr reads index 0.
                 Retval(i) = DS.Tables("TEMP").Rows(i).Item(1).ToString()
               Next
-              CachedObjDic = New CachedPropValList(PropValueListSql.Trim, Retval)
+              CachedValList = New CachedPropValList(PropValueListSql.Trim, Retval)
 
               If pCachedPropValListColl Is Nothing Then pCachedPropValListColl = New Collection
-              pCachedPropValListColl.Add(CachedObjDic, PropValueListSql.Trim)
+              pCachedPropValListColl.Add(CachedValList, PropValueListSql.Trim)
             Else
               TORTERIOMessaging.MessageAdd("Error evaluating LookupTable ('" & PropValueListSql & "')", "TORTERIO.TORTERIOTools.TORTERIOMeta.PropValueListArr", Nothing, MsgTypes.ERR, False, Nothing)
             End If
-          Else
           End If
         End If
         PropValueListArr = Retval
@@ -1016,9 +1013,9 @@ Public Class TORTERIOMeta
           ElseIf pCachedPropValIDsColl.Contains(PropValueListSql.Trim) = False Then
             FromCache = False
           Else
-            Dim CachedObjDic As CachedPropValIDs = DirectCast(pCachedPropValIDsColl.Item(PropValueListSql.Trim), CachedPropValIDs)
-            If Not CachedObjDic Is Nothing Then
-              Retval = CachedObjDic.pValIDs
+            Dim CachedValIDs As CachedPropValIDs = DirectCast(pCachedPropValIDsColl.Item(PropValueListSql.Trim), CachedPropValIDs)
+            If Not CachedValIDs Is Nothing Then
+              Retval = CachedValIDs.pValIDs
               FromCache = True
             Else
               FromCache = False
@@ -1029,17 +1026,17 @@ Public Class TORTERIOMeta
             Dim DS As New DataSet("TEMP")
             If DSFillFromSqlStr(DBConn, DS, PropValueListSql, "TEMP", True) > 0 Then
               ReDim Retval(DS.Tables("TEMP").Rows.Count - 1)
-              Dim CachedObjDic As CachedPropValIDs
+              Dim CachedValIDs As CachedPropValIDs
               Dim i As Integer
               For i = 0 To DS.Tables("TEMP").Rows.Count - 1
                 ' CInt throws on a DBNull or non-numeric first column. Under Resume Next that
                 ' element stays 0.
                 Retval(i) = CInt(DS.Tables("TEMP").Rows(i).Item(0))
               Next
-              CachedObjDic = New CachedPropValIDs(PropValueListSql.Trim, Retval)
+              CachedValIDs = New CachedPropValIDs(PropValueListSql.Trim, Retval)
 
               If pCachedPropValIDsColl Is Nothing Then pCachedPropValIDsColl = New Collection
-              pCachedPropValIDsColl.Add(CachedObjDic, PropValueListSql.Trim)
+              pCachedPropValIDsColl.Add(CachedValIDs, PropValueListSql.Trim)
             Else
               TORTERIOMessaging.MessageAdd("Error evaluating LookupTable ('" & PropValueListSql & "')", "TORTERIO.TORTERIOTools.TORTERIOMeta.PropValueIDArr", Nothing, MsgTypes.ERR, False, Nothing)
             End If
