@@ -1,7 +1,7 @@
 Imports System.Windows.Forms.DialogResult
-Imports TORTERIOMessaging
+Imports TORTERIO.TORTERIOTools.TORTERIOMessaging
 Imports TORTERIO.TORTERIOTools.TORTERIOTypeDescriptor
-Imports TORTERIOMeta
+Imports TORTERIO.TORTERIOTools.TORTERIOMeta
 
 ''' <summary>
 ''' Main form. It holds at most one config database, plus one test connection and its dataset, at a
@@ -268,21 +268,21 @@ Public Class F_MetaMain
                                            ByVal e As System.EventArgs _
                                            ) Handles CMD_TestClass_DBLoad.Click
         '*******************************************************************************
-        '* Function : Open Config MDB to Load Metadata
+        '* Function : Open Test MDB to Load Values for the TestClass
         '*******************************************************************************
         On Error Resume Next
 
         Me.Cursor = Cursors.WaitCursor
         Me.SuspendLayout()
         Dim MsgID As Long = MessagesLastID(MsgTypes.All)
-        Dim ConfigDB As String = TXT_TestClass_DBFullName.Text.Trim()
+        Dim TestDB As String = TXT_TestClass_DBFullName.Text.Trim()
 
-        If ConfigDB.Length > 0 AndAlso ConfigDB.ToUpper.EndsWith(".MDB") _
-        AndAlso My.Computer.FileSystem.FileExists(ConfigDB) Then
+        If TestDB.Length > 0 AndAlso TestDB.ToUpper.EndsWith(".MDB") _
+        AndAlso My.Computer.FileSystem.FileExists(TestDB) Then
             ' FinalizeTestDB also disposes pTestDS, so a dataset filled from the old connection
             ' never outlives it.
             Call FinalizeTestDB()
-            pTestDBConn = New ISHDBObject(MDBFileToOLEConnectionString(ConfigDB))
+            pTestDBConn = New ISHDBObject(MDBFileToOLEConnectionString(TestDB))
             If pTestDBConn Is Nothing OrElse MessagesErrOccured(MsgID) Then
                 Call MessageAdd("Error opening Database", _
                                 "TORTERIO.TORTERIOTools.TORTERIOMeta.F_Main.CMD_DBSelect_OpenDatabase.Click", _
