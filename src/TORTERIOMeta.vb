@@ -59,7 +59,7 @@ Public Class TORTERIOMeta
         Call myNew(DBConn, Nodes)
         If Err.Number <> 0 Then TORTERIOMessaging.MessageAdd("Error reading Metadata", "TORTERIO.TORTERIOTools.TORTERIOMeta.ConfigDB.New", Err, MsgTypes.ERR, False, Nothing)
       End If
-      On Error Resume Next
+      On Error GoTo 0
     End Sub
 
     '===================================================================================================================
